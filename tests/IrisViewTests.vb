@@ -44,6 +44,7 @@ Public Class IrisViewTests
 		Assert.True(cards.Initialize(folder))
 		Dim elm = Assert.Single(cards)
 		Assert.Equal({"7", "f1", "星の砂", "f5", "f6", "f44", "f45", "f46"}, {elm.ID, elm.PictID, elm.Name, elm.CardNo, elm.HolderPage, elm.LimitText, elm.FlavorText, elm.Illustrator})
+		Directory.Delete(folder, True)
 	End Sub
 
 	<Fact>
