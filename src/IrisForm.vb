@@ -74,7 +74,9 @@ Public Class IrisForm
 				' The stream stays open, as a Bitmap built from a stream needs it for the image's
 				' lifetime.
 				Dim bmp As New Bitmap(ms)
+				Dim OldImage As Image = PictureBox1.Image
 				PictureBox1.Image = bmp
+				If OldImage IsNot Nothing Then OldImage.Dispose()
 				PictureBox1.Refresh()
 			End If
 			' "$R" in the flavour text marks a line break.
